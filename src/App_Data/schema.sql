@@ -1,0 +1,10 @@
+CREATE TABLE UserAccounts (UserID NVARCHAR(255) PRIMARY KEY, FirstName NVARCHAR(100), Surname NVARCHAR(100));
+CREATE TABLE SecurityGroups (SecurityGroupID INTEGER PRIMARY KEY, SecurityGroupName NVARCHAR(255), ADSecurityGroup BIT);
+CREATE TABLE SecurityGroupsMembership (SecurityGroupID INTEGER, UserID NVARCHAR(255));
+CREATE TABLE SecurityAdmins (SecurityAdminID INTEGER PRIMARY KEY, UserID NVARCHAR(255), SecurityGroupID INTEGER);
+CREATE TABLE SecurityAdminRoles (SecurityAdminID INTEGER, RoleName NVARCHAR(100));
+CREATE TABLE SystemSettings (ShowSecAdminMenus BIT, BaseColor NVARCHAR(20));
+CREATE TABLE RestrictedFeatures (FeatureName NVARCHAR(100) PRIMARY KEY, Allowed BIT);
+CREATE TABLE GridSettings (UserID NVARCHAR(255), GridName NVARCHAR(100), ScreenResolution NVARCHAR(20), PageSize NVARCHAR(10));
+INSERT INTO SystemSettings (ShowSecAdminMenus, BaseColor) VALUES (1, '#0072C6');
+INSERT INTO RestrictedFeatures (FeatureName, Allowed) VALUES ('ChangeSecAdminRoles', 1);
