@@ -19,7 +19,7 @@ build() {
   cp node_modules/jquery/dist/jquery.min.js src/App_JScript/jquery-1.12.4.min.js
 }
 
-# start DATABASE SITE:PORT... - the SQL Server stand-in on DATABASE (made from the schema), then one FastCGI server and nginx site per SITE:PORT
+# start DATABASE SITE:PORT... - the SQL Server stand-in on DATABASE, then one FastCGI server and nginx site per SITE:PORT
 start() {
   mkdir -p "$RUN/tmp"
   mono stubs/SqlServer/bin/SqlServer.exe $SQL_PORT "$1" > "$RUN/sqlserver.log" 2>&1 & echo $! > "$RUN/sqlserver.pid"
