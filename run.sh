@@ -62,7 +62,7 @@ case "${1:-}" in
     sqlite3 "$RUN/test.db" < src/App_Data/schema.sql
     start "$RUN/test.db" "$ROOT/src:8080" "$RUN/passive:8081"
     mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" tests/bin/Tests.dll -parallel none | tee "$RUN/tests.log"
-    awk '/Total:/ { gsub(",", ""); print "Tests: " $3 - $7 - $9 - $11 " passed, " $7 + $9 " failed" }' "$RUN/tests.log" | tail -1
+    awk '/Total:/ { gsub(",", ""); print "Tests: " $3 - $5 - $7 - $9 " passed, " $5 + $7 " failed" }' "$RUN/tests.log" | tail -1
     ;;
   start)
     build
