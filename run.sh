@@ -61,8 +61,9 @@ case "${1:-}" in
     trap stop EXIT
     sqlite3 "$RUN/test.db" < src/App_Data/schema.sql
     start "$RUN/test.db" "$ROOT/src:8080" "$RUN/passive:8081"
-    mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" tests/bin/Tests.dll -parallel none | tee "$RUN/tests.log"
+    mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" tests/bin/Tests.dll -parallel none | tee "$RUN/tests.log" || status=$?
     awk '/Total:/ { gsub(",", ""); print "Tests: " $3 - $5 - $7 - $9 " passed, " $5 + $7 " failed" }' "$RUN/tests.log" | tail -1
+    exit ${status:-0}
     ;;
   start)
     build
