@@ -1,6 +1,6 @@
 #!/bin/bash
 # bash run.sh test   installs what the project needs, builds it and runs all tests
-# bash run.sh start  builds and starts the site on http://127.0.0.1:8080 (bash run.sh stop stops it)
+# bash run.sh start  installs what the project needs, builds and starts the site on http://127.0.0.1:8080 (bash run.sh stop stops it)
 set -euo pipefail
 cd "$(dirname "$0")"
 ROOT=$PWD
@@ -39,7 +39,7 @@ http { access_log off; client_body_temp_path $RUN/tmp; fastcgi_temp_path $RUN/tm
 CONF
   nginx -c "$RUN/nginx.conf"
   for site in "$@"; do
-    for i in $(seq 60); do curl -s -o /dev/null "http://127.0.0.1:${site##*:}/" && break; sleep 1; done
+    for i in $(seq 60); do [[ $(curl -s -o /dev/null -w '%{http_code}' "http://127.0.0.1:${site##*:}/") =~ ^(000|502)$ ]] || break; sleep 1; done
   done
 }
 
@@ -66,6 +66,7 @@ case "${1:-}" in
     exit ${status:-0}
     ;;
   start)
+    install
     build
     stop
     DB=src/App_Data/securityadmins.db
