@@ -162,7 +162,7 @@ Partial Class admin_securityadmins_default
 
                 Session("UserSGID") = strArr(1)
                 Session("SecurityAdminID") = strArr(0)
-                Session("UserSGType") = "User"
+                Session("UserSGType") = "SecurityGroup"
                 Session("UserOrSecurityGroupName") = strArr(4)
 
                 Response.Redirect("edit.aspx")
